@@ -13,10 +13,10 @@ Partial Class frmH2554MH
 	Friend WithEvents lblTantoNM As System.Windows.Forms.Label
 	Friend WithEvents lblSDate As System.Windows.Forms.Label
 	Friend WithEvents lblDenp As System.Windows.Forms.Label
-	Friend WithEvents txtSDate As WelvolorTextBox.WelvolorTextBox
-	Friend WithEvents txtDenp As WelvolorTextBox.WelvolorTextBox
-	Friend WithEvents txtTenpo As WelvolorTextBox.WelvolorTextBox
-	Friend WithEvents txtTanto As WelvolorTextBox.WelvolorTextBox
+	Friend WithEvents txtSDate As NnsTextBox.NnsTextBox
+	Friend WithEvents txtDenp As NnsTextBox.NnsTextBox
+	Friend WithEvents txtTenpo As NnsTextBox.NnsTextBox
+	Friend WithEvents txtTanto As NnsTextBox.NnsTextBox
 	Friend WithEvents cboTenpo As System.Windows.Forms.ComboBox
 	Friend WithEvents cboTanto As System.Windows.Forms.ComboBox
 	Friend WithEvents lblPrinter As System.Windows.Forms.Label
@@ -25,14 +25,14 @@ Partial Class frmH2554MH
 	 Friend WithEvents mrsMeisai As GrapeCity.Win.MultiRow.GcMultiRow
 	Friend WithEvents Template_F2554F1 As H2554MH.Template_H2554MH
 	Friend WithEvents lblKara As System.Windows.Forms.Label
-	Friend WithEvents txtTDateE As WelvolorTextBox.WelvolorTextBox
-	Friend WithEvents txtTDateS As WelvolorTextBox.WelvolorTextBox
-	Friend WithEvents txtBiko As WelvolorTextBox.WelvolorTextBox
+	Friend WithEvents txtTDateE As NnsTextBox.NnsTextBox
+	Friend WithEvents txtTDateS As NnsTextBox.NnsTextBox
+	Friend WithEvents txtBiko As NnsTextBox.NnsTextBox
 	Friend WithEvents lblBiko As System.Windows.Forms.Label
 	Friend WithEvents lblTenpoNM2 As System.Windows.Forms.Label
 	Friend WithEvents cboTenpo2 As System.Windows.Forms.ComboBox
 	Friend WithEvents Label1 As System.Windows.Forms.Label
-	Friend WithEvents txtTenpo2 As WelvolorTextBox.WelvolorTextBox
+	Friend WithEvents txtTenpo2 As NnsTextBox.NnsTextBox
 
 	Public Sub New()
 		mblnFkeyUse = New Boolean(24) {}
