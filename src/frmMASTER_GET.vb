@@ -61,4 +61,10 @@ Namespace Global.frmMASTER_GET
 
     End Class
 
+    ''' <summary>
+    ''' 入出力 (この画面から呼ぶものは無し)
+    ''' </summary>
+    Public Class clsIO
+    End Class
+
 End Namespace
