@@ -37,9 +37,9 @@ Partial Public Class frmH2554MH
                         msg = "処理日の入力がありません" : GoTo FuncEnd
                     Case 9
                         msg = "伝票番号の入力がありません"
-                    ' Fields 3 and 4 may be empty: they set no message, but an empty one still
-                    ' ends the scan.
+                    ' Fields 3 and 4 may be empty: the scan goes on to the next field.
                     Case 3, 4
+                        Continue For
                 End Select
                 Exit For
             End If

@@ -244,7 +244,6 @@ Partial Public Class frmH2554MH
                                 .mintTENPO = CInt(gdtb店舗範囲.Rows(int範囲内行).Item("TENPOCD").ToString)
 
                                 intMRow = intMRow + 1
-                                intIndex = intIndex + 1
                                 gobjBUDUMIH.mudtM(intMRow) = gudtMeisai(intRow + 1)
                                 ' The copy on the line above carries the row's own store, so the
                                 ' store from the range is written again on the copied line.
@@ -273,10 +272,10 @@ Partial Public Class frmH2554MH
 
                 ' Only the first M line carries the memo. Prefixing "" turns a Nothing text into
                 ' an empty string.
-                If intMRow = 1 Then
+                If intMRow >= 1 Then
                     'Memoは店別の１行目のデータより取得
                     '備考はカンマを付加しない
-                    gobjBUDUMIH.mudtM(intMRow).mstrMEMO = "" & txtBiko.Text
+                    gobjBUDUMIH.mudtM(1).mstrMEMO = "" & txtBiko.Text
                 End If
 
             Next
