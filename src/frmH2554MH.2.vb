@@ -264,7 +264,7 @@ Partial Public Class frmH2554MH
                         txtTanto.Focus()
                     Else
                         mrsMeisai.Focus()
-                        mrsMeisai.CurrentCellPosition = New CellPosition(rowcntB, "KOSU")
+                        mrsMeisai.CurrentCellPosition = New CellPosition(rowcntB, "BUDUMIP_N")
                     End If
                 End If
             Case 4 '季節
