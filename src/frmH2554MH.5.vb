@@ -207,7 +207,7 @@ Partial Public Class frmH2554MH
         End With
 
         '歩進み変更M-Arrayの設定
-        ReDim gobjBUDUMIH.mudtM(gudtMeisai.Length)
+        ReDim gobjBUDUMIH.mudtM(mrsMeisai.RowCount * gint範囲店舗数)
 
         ' In delete mode no lines are copied, so mintM_Max ends as 0 and only the key identifies
         ' the slip.
