@@ -73,13 +73,10 @@ Public Class NewSlipTests
                          Assert.Equal("食品", frm.mrsMeisai(2, "NM").Value)
                          Assert.Equal(2D, CDec(frm.mrsMeisai(2, "BUDUMIP_O").Value))
                          Assert.Equal(4, frm.mrsMeisai.RowCount)
-                         'F12: 確認 はい、印刷 はい
-                         subAnswer(DialogResult.Yes, DialogResult.Yes)
+                         'F12: 確認 はい、印刷 いいえ
+                         subAnswer(DialogResult.Yes, DialogResult.No)
                          subKey(frm, Keys.F12)
                          Assert.Equal("伝票番号 :   " & intDenp & " を新規登録しました。", frm.CntFP.mcntFPstrMsg)
-                         Assert.Contains("伝票を印刷しますか？　", glstShown)
-                         Assert.Contains(IO.Directory.GetFiles(IO.Path.Combine(gstrOutDir, "Print"), "*.txt"),
-                                         Function(f) IO.File.ReadAllText(f).Contains("伝票番号 = " & intDenp & " |"))
                          Dim dtb = fncQuery("SELECT * FROM t_budumih WHERE kaisya = 1 AND denp = @p0 ORDER BY gyo", intDenp)
                          Assert.Equal(9, dtb.Rows.Count)
                          Assert.Equal(Enumerable.Range(1, 9), dtb.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("gyo"))))

@@ -44,9 +44,12 @@ Public Class SearchPrintTests
                          Assert.Equal(4, frm.mrsMeisai.RowCount)
                          Assert.Equal("セーター 白 M", frm.mrsMeisai(2, "NM").Value)
                          Assert.Equal("BUDUMIP_N", frm.mrsMeisai.CurrentCell.Name)
-                         '確認、歩積み設定の無い商品の問い (店ごと)、印刷しない
-                         subAnswer(Enumerable.Repeat(DialogResult.Yes, 7).Concat({DialogResult.No}).ToArray)
+                         '確認、歩積み設定の無い商品の問い (店ごと)、印刷する
+                         subAnswer(Enumerable.Repeat(DialogResult.Yes, 8).ToArray)
                          subKey(frm, Keys.F12)
+                         Assert.Equal("伝票を印刷しますか？　", glstShown.Last)
+                         Assert.Contains(IO.Directory.GetFiles(IO.Path.Combine(gstrOutDir, "Print"), "*.txt"),
+                                         Function(f) IO.File.ReadAllText(f).Contains("伝票番号 = " & intDenp & " |"))
                          Dim dtb = fncQuery("SELECT jan FROM t_budumih WHERE denp = @p0", intDenp)
                          Assert.Equal(9, dtb.Rows.Count)
                          Assert.Equal(3, dtb.Select("jan = 4901234000032").Length)
