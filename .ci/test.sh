@@ -10,7 +10,7 @@ out=tests/bin/Debug/net48
 cp "$pkgs"xunit.runner.console/2.9.3/tools/net472/* "$out"/
 cd "$out"
 set +e
-MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe H2554MH.Tests.dll -parallel none -noshadow | tee /tmp/h2554mh-test.log
+MONO_IOMAP=all timeout 1500 xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe H2554MH.Tests.dll -parallel none -noshadow | tee /tmp/h2554mh-test.log
 rc=${PIPESTATUS[0]}
 set -e
 line=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' /tmp/h2554mh-test.log | tail -1)

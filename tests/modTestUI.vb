@@ -65,16 +65,31 @@ Public Module modTestUI
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If frm.Modal AndAlso frm.Visible AndAlso Not mhsHandled.Contains(frm) Then
                 mhsHandled.Add(frm)
+                AddHandler frm.VisibleChanged, AddressOf subForget
                 glstShown.Add(fncFormText(frm))
-                If gqueAnswer.Count > 0 Then
-                    gqueAnswer.Dequeue()(frm)
-                Else
+                Try
+                    If gqueAnswer.Count > 0 Then
+                        gqueAnswer.Dequeue()(frm)
+                    Else
+                        frm.DialogResult = DialogResult.Cancel
+                    End If
+                Catch ex As Exception
+                    Console.WriteLine("応答失敗: " & fncFormText(frm) & " " & ex.ToString)
                     frm.DialogResult = DialogResult.Cancel
-                End If
+                End Try
                 Exit For
             End If
         Next
-        mhsHandled.RemoveWhere(Function(f) Not f.Visible)
+    End Sub
+
+    ''' <summary>
+    ''' 閉じた画面は次に開いた時にまた応答する
+    ''' </summary>
+    Private Sub subForget(sender As Object, e As EventArgs)
+        Dim frm As Form = CType(sender, Form)
+        If frm.Visible Then Exit Sub
+        RemoveHandler frm.VisibleChanged, AddressOf subForget
+        mhsHandled.Remove(frm)
     End Sub
 
     ''' <summary>
