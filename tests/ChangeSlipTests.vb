@@ -1,4 +1,3 @@
-Imports H2554MH
 Imports GrapeCity.Win.MultiRow
 
 ''' <summary>

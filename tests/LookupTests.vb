@@ -1,5 +1,3 @@
-Imports H2554MH
-
 ''' <summary>
 ''' マスタ検索・カレンダー・担当者変更 (GAPS 6, 7, 10)
 ''' </summary>

@@ -1,5 +1,3 @@
-Imports H2554MH
-
 ''' <summary>
 ''' 共通ツール・マスタ名称・JAN・歩積み計算の規則
 ''' </summary>

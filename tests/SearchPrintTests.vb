@@ -1,5 +1,3 @@
-Imports H2554MH
-
 ''' <summary>
 ''' 品番・季節検索 (GAPS 8)、印刷 (GAPS 9)、画面定義設定 (GAPS 11)
 ''' </summary>

@@ -1,5 +1,3 @@
-Imports H2554MH
-
 ''' <summary>
 ''' 起動・F1・F3・ヘッダー入力チェック (GAPS 1, 12, 13)
 ''' </summary>
