@@ -71,7 +71,13 @@ Public Class NewSlipTests
                          subType(frm, "10")
                          Assert.Equal("食品", frm.mrsMeisai(2, "NM").Value)
                          Assert.Equal(2D, CDec(frm.mrsMeisai(2, "BUDUMIP_O").Value))
-                         Assert.Equal(4, frm.mrsMeisai.RowCount)
+                         '削除にチェックした行は登録しない
+                         SelectionActions.MoveToNextCell.Execute(frm.mrsMeisai)
+                         SelectionActions.MoveToNextCell.Execute(frm.mrsMeisai)
+                         subType(frm, "1")
+                         subType(frm, "49123456")
+                         ChangeSlipTests.subClickCheck(frm, 3)
+                         Assert.Equal(5, frm.mrsMeisai.RowCount)
                          'F12: 確認 はい、印刷 いいえ
                          subAnswer(DialogResult.Yes, DialogResult.No)
                          subKey(frm, Keys.F12)
@@ -88,6 +94,7 @@ Public Class NewSlipTests
                          Assert.Equal(3D, CDec(drJan("budumie_n")))
                          Assert.Equal(1, CInt(dtb.Select("jan = 4901234000018")(0)("budumi_flg")))
                          Assert.Equal(3, dtb.Select("kubn = 0 AND bumon = 10").Length)
+                         Assert.Empty(dtb.Select("jan = 49123456"))
                          For Each dr As DataRow In dtb.Rows
                              Assert.Equal(20270101, CInt(dr("tdates")))
                              Assert.Equal(20270131, CInt(dr("tdatee")))
