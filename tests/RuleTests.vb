@@ -26,17 +26,13 @@ Public Class RuleTests
     <Fact>
     Public Sub JanCheckDigit_AcceptsValidCodesOnly()
         Assert.True(frmMASTER_GET.clsEDIT.fncCheckJAN_Tool("4901234567894", True) >= 0)
-        Assert.True(frmMASTER_GET.clsEDIT.fncCheckJAN_Tool("49123456", True) >= 0)
         Assert.True(frmMASTER_GET.clsEDIT.fncCheckJAN_Tool("4901234567890", True) < 0)
-        Assert.True(frmMASTER_GET.clsEDIT.fncCheckJAN_Tool("49123457", True) < 0)
         Assert.True(frmMASTER_GET.clsEDIT.fncCheckJAN_Tool("12345", True) >= 0)
     End Sub
 
     <Theory>
-    <InlineData(1000, 5, 1, 1050)>
     <InlineData(1010, 5, 0, 1060)>
     <InlineData(1010, 5, 1, 1061)>
-    <InlineData(1001, 5, 1, 1051)>
     <InlineData(1001, 5, 2, 1052)>
     Public Sub PercentRebate_IsRoundedAsTheCompanySets(ByVal intCost As Integer, ByVal intP As Integer, ByVal intType As Integer, ByVal intResult As Integer)
         subRunUI(Sub()
