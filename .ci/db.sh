@@ -4,6 +4,10 @@
 set -e
 here=$(cd "$(dirname "$0")/.." && pwd)
 if ! pg_lsclusters -h 2>/dev/null | grep -q online; then
+    # a lock left by a server of an earlier machine image stops the start
+    for lock in /var/run/postgresql/.s.PGSQL.*.lock; do
+        [ -f "$lock" ] && ! ps -p "$(head -1 "$lock")" -o comm= | grep -q postgres && rm -f "$lock" "${lock%.lock}"
+    done
     pg_ctlcluster 15 main start
 fi
 db=${H2554MH_DB:-h2554mh}
