@@ -124,10 +124,9 @@ Namespace frmDENP_GET
         ''' 条件に合う伝票の一覧 (新しい順)
         ''' </summary>
         Private Function fncGetDENP() As DataTable
-            Dim cnn As NpgsqlConnection = If(mcnnMate, gobjCommDB.mcnnMate)
-            If cnn.State = ConnectionState.Closed Then cnn.Open()
+            If mcnnMate.State = ConnectionState.Closed Then mcnnMate.Open()
             Dim dtb As New DataTable
-            Using cmd As New NpgsqlCommand(C_SQL一覧, cnn)
+            Using cmd As New NpgsqlCommand(C_SQL一覧, mcnnMate)
                 cmd.Parameters.AddWithValue("p0", gintInIKaisya)
                 cmd.Parameters.AddWithValue("p1", gintIn処理日付)
                 cmd.Parameters.AddWithValue("p2", gintIn店舗)

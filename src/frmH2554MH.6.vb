@@ -18,8 +18,6 @@ Partial Public Class frmH2554MH
         strSQL &= "SELECT h.kaisya, h.sdate, h.denp, h.gyo, h.tenpo, h.tenpo2, h.kubn, h.jan, h.bumon,"
         strSQL &= " h.budumip_o, h.budumipkin_o, h.budumie_o, h.budumip_n, h.budumipkin_n, h.budumie_n,"
         strSQL &= " h.sdkin, h.budumi_flg, h.tanto, h.jikkou, h.tdates, h.tdatee, h.memo,"
-        strSQL &= " COALESCE(s.nm, '') AS syohnnm,"
-        strSQL &= " COALESCE(b.bumonnm, '') AS bumonnm,"
         '名称　区分 0:部門名 1:商品名
         strSQL &= " CASE WHEN h.kubn = 0 THEN COALESCE(b.bumonnm, '') ELSE COALESCE(s.nm, '') END AS nm,"
         strSQL &= " COALESCE(t.tantonm, '') AS tantonm,"

@@ -122,10 +122,6 @@ Namespace GrapeCity.Win.MultiRow
             mdicMap(keys) = action
         End Sub
 
-        Public Sub Unregister(ByVal keys As Keys)
-            mdicMap.Remove(keys)
-        End Sub
-
         Friend Function Find(ByVal keys As Keys) As GridAction
             Dim objAction As GridAction = Nothing
             mdicMap.TryGetValue(keys, objAction)
