@@ -31,13 +31,18 @@ Public Class FatalPathTests
             Try
                 Dim strWin As String = Nothing
                 Dim sw = Stopwatch.StartNew()
-                Do While strWin Is Nothing AndAlso sw.ElapsedMilliseconds < 30000 AndAlso Not prc.HasExited
+                ' 確認が表示されて (IsViewable) から Enter を送る; 終了するまで繰り返す
+                Do While Not prc.HasExited AndAlso sw.ElapsedMilliseconds < 40000
                     Threading.Thread.Sleep(200)
-                    strWin = fncRun("xwininfo", "-root -tree").Split({vbLf}, StringSplitOptions.None).
+                    Dim strFound As String = fncRun("xwininfo", "-root -tree").Split({vbLf}, StringSplitOptions.None).
                         Where(Function(l) l.Contains("""確認""")).Select(Function(l) l.Trim.Split(" "c)(0)).FirstOrDefault
+                    If strFound IsNot Nothing AndAlso fncRun("xwininfo", "-id " & strFound).Contains("IsViewable") Then
+                        strWin = strFound
+                        fncRun("xdotool", "windowfocus " & strWin & " key Return")
+                        prc.WaitForExit(3000)
+                    End If
                 Loop
                 Assert.NotNull(strWin)
-                fncRun("xdotool", "windowfocus --sync " & strWin & " key Return")
                 Assert.True(prc.WaitForExit(15000))
                 Assert.Equal(0, prc.ExitCode)
             Finally
