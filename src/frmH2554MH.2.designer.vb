@@ -196,6 +196,7 @@ Partial Class frmH2554MH
 				If Not .txtDenp.Enabled Then
 					.txtDenp.Enabled = True
 				End If
+				.mrsMeisai.Enabled = True
 				.lblTenpoNM.BackColor = System.Drawing.Color.FromArgb(192, 255, 255)
 				.lblTantoNM.BackColor = System.Drawing.Color.FromArgb(192, 255, 255)
 			End With

@@ -428,6 +428,7 @@ Partial Public Class frmH2554MH
                             MessageBox.Show(strErr_Msg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
                             mblnERR_On = True
+                            CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "00000")
                             fnc検索ByMasterGet(0, Nothing)
 
                         End If

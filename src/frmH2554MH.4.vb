@@ -163,13 +163,14 @@ FuncEnd:
         End If
     End Sub
     Private Sub cboTenpo_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTenpo.DropDown
-        ' Widened by the name label's width while the list is open; DropDownClosed and
-        ' SelectionChangeCommitted each take this width back.
+        ' Widened by the name label's width while the list is open; DropDownClosed takes this
+        ' width back once (Mono raises it twice on a pick, as SelectionChangeCommitted moves
+        ' the focus).
         cboTenpo.Width += lblTenpoNM.Width
     End Sub
 
     Private Sub cboTenpo_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTenpo.DropDownClosed
-        cboTenpo.Width -= lblTenpoNM.Width
+        If cboTenpo.Width > lblTenpoNM.Width Then cboTenpo.Width -= lblTenpoNM.Width
         ' Focus moves store, second store, staff, then target period start.
         Me.txtTenpo2.Focus()
     End Sub
@@ -178,7 +179,6 @@ FuncEnd:
         ' table's row order.
         txtTenpo.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex).Item("CD").ToString
         lblTenpoNM.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex).Item("NM").ToString
-        cboTenpo.Width -= lblTenpoNM.Width
         Me.txtTenpo2.Focus()
 
     End Sub
@@ -188,14 +188,13 @@ FuncEnd:
     End Sub
 
     Private Sub cboTenpo2_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTenpo2.DropDownClosed
-        cboTenpo2.Width -= lblTenpoNM2.Width
+        If cboTenpo2.Width > lblTenpoNM2.Width Then cboTenpo2.Width -= lblTenpoNM2.Width
         Me.txtTanto.Focus()
     End Sub
 
     Private Sub cboTenpo2_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTenpo2.SelectionChangeCommitted
         txtTenpo2.Text = gdtbTENPO.Rows(cboTenpo2.SelectedIndex).Item("CD").ToString
         lblTenpoNM2.Text = gdtbTENPO.Rows(cboTenpo2.SelectedIndex).Item("NM").ToString
-        cboTenpo2.Width -= lblTenpoNM2.Width
         Me.txtTanto.Focus()
 
     End Sub
@@ -205,13 +204,12 @@ FuncEnd:
     End Sub
 
     Private Sub cboTanto_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.DropDownClosed
-        cboTanto.Width -= lblTantoNM.Width
+        If cboTanto.Width > lblTantoNM.Width Then cboTanto.Width -= lblTantoNM.Width
         Me.txtTDateS.Focus()
     End Sub
     Private Sub cboTanto_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.SelectionChangeCommitted
         txtTanto.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex).Item("CD").ToString
         lblTantoNM.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex).Item("NM").ToString
-        cboTanto.Width -= lblTantoNM.Width
         Me.txtTDateS.Focus()
 
     End Sub

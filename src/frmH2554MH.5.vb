@@ -228,8 +228,12 @@ Partial Public Class frmH2554MH
                             If genmMode = 処理Mode.新規 Then
                                 If .mintBUDUMI_FLG = 0 And .mintKUBN = 1 And CInt(mrsMeisai(intRow, "chkDelete").Value) = 0 Then
                                     ' Declining returns -1 and stops the whole build. The caller
-                                    ' must treat -1 as cancelled, not as zero lines.
+                                    ' must treat -1 as cancelled, not as zero lines; the line
+                                    ' numbers given so far are cleared, so F12 can run again.
                                     If MessageBox.Show((intRow + 1).ToString & "行目の" & gstrMsg歩積み設定, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) <> Windows.Forms.DialogResult.Yes Then
+                                        For intI = 1 To intRow + 1
+                                            gudtMeisai(intI).mintGYO = 0
+                                        Next
                                         Return -1
                                     End If
 
@@ -587,7 +591,7 @@ Partial Public Class frmH2554MH
             If .mblnOutFlag = True Then
 
                 Select Case intMaster
-                    Case -14     '担当者DBにない場合
+                    Case -14, 0     '担当者DBにない場合
                         CntHP.mcntHP_NAME(8) = .mlngOutCD.ToString
                         Call subTANTO_Get(True)
                     ' For departments the focus stays where it is. Other masters move on to the

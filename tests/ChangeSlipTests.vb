@@ -83,7 +83,7 @@ Public Class ChangeSlipTests
     End Sub
 
     <Fact>
-    Public Sub ExecutedSlip_IsShownReadOnly()
+    Public Sub ExecutedSlip_IsShownReadOnlyUntilTheNextSlip()
         subRunUI(Sub()
                      Dim intDenp As Integer = fncStoredSlip(1)
                      Dim frm = fncStartForm()
@@ -94,6 +94,15 @@ Public Class ChangeSlipTests
                          Assert.Equal(5, frm.mrsMeisai.RowCount)
                          Assert.False(frm.mrsMeisai.Enabled)
                          Assert.False(frm.CntFP.mcntFPintF_FUNC(12))
+                         'F3 の後の伝票は変更できる
+                         Dim intDenpA As Integer = fncStoredSlip()
+                         subKey(frm, Keys.F3)
+                         subReadSlip(frm, intDenpA)
+                         frm.mrsMeisai.CurrentCellPosition = New CellPosition(0, "BUDUMIP_N")
+                         NewSlipTests.subType(frm, "7")
+                         subAnswer(DialogResult.Yes)
+                         subKey(frm, Keys.F12)
+                         Assert.Equal(7D, CDec(fncQuery("SELECT budumip_n FROM t_budumih WHERE denp = @p0 AND gyo = 1", intDenpA).Rows(0)(0)))
                      Finally
                          frm.Close()
                      End Try

@@ -58,6 +58,41 @@ Public Class LookupTests
                  End Sub)
     End Sub
 
+    ''' <summary>
+    ''' コンボを X のクリックで開き、intRow 行目をクリックで選ぶ
+    ''' </summary>
+    Private Shared Sub subClickPick(ByVal cbo As ComboBox, ByVal intRow As Integer)
+        Dim pt As Drawing.Point = cbo.PointToScreen(New Drawing.Point(cbo.Width \ 2, cbo.Height \ 2))
+        FatalPathTests.fncRun("xdotool", "mousemove " & pt.X & " " & pt.Y & " click 1")
+        subWait(Function() cbo.DroppedDown)
+        pt = cbo.PointToScreen(New Drawing.Point(cbo.Width \ 2, cbo.Height + cbo.ItemHeight * intRow + cbo.ItemHeight \ 2))
+        FatalPathTests.fncRun("xdotool", "mousemove " & pt.X & " " & pt.Y & " click 1")
+        subWait(Function() Not cbo.DroppedDown)
+        subPump()
+    End Sub
+
+    <Fact>
+    Public Sub Combos_FillCodeAndNameAndKeepTheirWidth()
+        subRunUI(Sub()
+                     Dim frm = fncStartForm()
+                     Try
+                         For Each objPick In {Tuple.Create(frm.cboTenpo, frm.txtTenpo, frm.lblTenpoNM, gdtbTENPO, 0),
+                                              Tuple.Create(frm.cboTenpo, frm.txtTenpo, frm.lblTenpoNM, gdtbTENPO, 2),
+                                              Tuple.Create(frm.cboTenpo2, frm.txtTenpo2, frm.lblTenpoNM2, gdtbTENPO, 3),
+                                              Tuple.Create(frm.cboTanto, frm.txtTanto, frm.lblTantoNM, gdtbTANTO, 1),
+                                              Tuple.Create(frm.cboTanto, frm.txtTanto, frm.lblTantoNM, gdtbTANTO, 0)}
+                             Dim intWidth As Integer = objPick.Item1.Width
+                             subClickPick(objPick.Item1, objPick.Item5)
+                             Assert.Equal(CInt(objPick.Item4.Rows(objPick.Item5)("CD")), fncCheck_CInt(objPick.Item2.Text))
+                             Assert.Equal(objPick.Item4.Rows(objPick.Item5)("NM").ToString, objPick.Item3.Text)
+                             Assert.Equal(intWidth, objPick.Item1.Width)
+                         Next
+                     Finally
+                         frm.Close()
+                     End Try
+                 End Sub)
+    End Sub
+
     <Fact>
     Public Sub GridLookups_FillTheCodeCell()
         subRunUI(Sub()
@@ -90,20 +125,27 @@ Public Class LookupTests
         subRunUI(Sub()
                      Dim frm = fncStartForm()
                      Dim lblName As Control = frm.CntHP.Controls.Find("lblHP9", True)(0)
+                     Dim lblCode As Control = frm.CntHP.Controls.Find("lblHP8", True)(0)
                      Try
-                         '誤ったパスワード
+                         '誤ったパスワード、開いた一覧を取消: 元の担当者のまま
                          subAnswer(fncPick(2))
                          subAnswer(fncPassWord("1"))
                          subKey(frm, Keys.ShiftKey)
                          subKey(frm, Keys.F1)
                          Assert.Contains("パスワードが違います。担当者入力できません", glstShown)
                          Assert.Equal(1L, glngIni担当者)
-                         '正しいパスワード
+                         Assert.Equal(1, fncCheck_CInt(lblCode.Text))
+                         Assert.Equal("山田 太郎", lblName.Text)
+                         '誤ったパスワードの後の一覧で選び、正しいパスワード
+                         subAnswer(fncPick(2))
+                         subAnswer(fncPassWord("9999"))
+                         subAnswer(DialogResult.OK)
                          subAnswer(fncPick(2))
                          subAnswer(fncPassWord("1234"))
                          subKey(frm, Keys.ShiftKey)
                          subKey(frm, Keys.F1)
                          Assert.Equal(2L, glngIni担当者)
+                         Assert.Equal(2, fncCheck_CInt(lblCode.Text))
                          Assert.Equal("佐藤 花子", lblName.Text)
                          'パスワードの無い担当者
                          subAnswer(fncPick(1))

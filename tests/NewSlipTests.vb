@@ -113,6 +113,40 @@ Public Class NewSlipTests
     End Sub
 
     <Fact>
+    Public Sub RebateQuestionDeclinedAtF12_NextF12StoresTheSlip()
+        subRunUI(Sub()
+                     Dim ctlEdit As Control = Nothing
+                     Dim frm = fncNewSlip(ctlEdit)
+                     Try
+                         Dim intDenp As Integer = CInt(frm.txtDenp.Text)
+                         subType(frm, "1")
+                         subType(frm, "4901234567894")
+                         subType(frm, "5")
+                         '季節 秋冬: 歩積み設定の無い セーター 白 M
+                         subAnswer(Sub(f)
+                                       CType(f.Controls.Find("cboKisetu", True)(0), ComboBox).SelectedIndex = 1
+                                       CType(f.Controls.Find("dgvJanList", True)(0), DataGridView).Rows(0).Cells("chkSelect").Value = True
+                                       CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                   End Sub)
+                         subKey(frm, Keys.F4)
+                         '確認 はい、2行目の問いに いいえ: 登録しない
+                         subAnswer(DialogResult.Yes, DialogResult.No)
+                         subKey(frm, Keys.F12)
+                         Assert.Equal("実行時のデータチェックで失敗しました。 処理を中止します。", glstShown.Last)
+                         Assert.Equal(0, fncQuery("SELECT * FROM t_budumih WHERE denp = @p0", intDenp).Rows.Count)
+                         '再度 F12: 確認と問い (店ごと) に はい、印刷 いいえ
+                         subAnswer(DialogResult.Yes, DialogResult.Yes, DialogResult.Yes, DialogResult.Yes, DialogResult.No)
+                         subKey(frm, Keys.F12)
+                         Assert.Equal("伝票番号 :   " & intDenp & " を新規登録しました。", frm.CntFP.mcntFPstrMsg)
+                         Dim dtb = fncQuery("SELECT gyo FROM t_budumih WHERE denp = @p0 ORDER BY gyo", intDenp)
+                         Assert.Equal(Enumerable.Range(1, 6), dtb.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("gyo"))))
+                     Finally
+                         frm.Close()
+                     End Try
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DetailCodes_AreRefusedWhenWrong()
         subRunUI(Sub()
                      Dim ctlEdit As Control = Nothing
