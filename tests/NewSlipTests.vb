@@ -125,8 +125,7 @@ Public Class NewSlipTests
                          '季節 秋冬: 歩積み設定の無い セーター 白 M
                          subAnswer(Sub(f)
                                        CType(f.Controls.Find("cboKisetu", True)(0), ComboBox).SelectedIndex = 1
-                                       CType(f.Controls.Find("dgvJanList", True)(0), DataGridView).Rows(0).Cells("chkSelect").Value = True
-                                       CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                       SearchPrintTests.subTickAll(f)
                                    End Sub)
                          subKey(frm, Keys.F4)
                          '確認 はい、2行目の問いに いいえ: 登録しない

@@ -7,7 +7,7 @@ Public Class SearchPrintTests
     ''' <summary>
     ''' 検索画面で全行にチェックして OK
     ''' </summary>
-    Private Shared Sub subTickAll(ByVal f As Form)
+    Friend Shared Sub subTickAll(ByVal f As Form)
         Dim dgv = CType(f.Controls.Find("dgvJanList", True)(0), DataGridView)
         For Each row As DataGridViewRow In dgv.Rows
             row.Cells("chkSelect").Value = True
