@@ -334,9 +334,9 @@ Partial Public Class frmH2554MH
         strFileName = gstrAPL_PATH & C_FILE_MyXML   '設定ファイル
         Dim sr As StreamReader
         Dim serializer As New XmlSerializer(GetType(XmlData))
-        'ファイルを開く
-        sr = New StreamReader(strFileName, System.Text.Encoding.Default)
         Try
+            'ファイルを開く
+            sr = New StreamReader(strFileName, System.Text.Encoding.Default)
             '逆シリアル化してオブジェクトを得る
             mXml画面定義 = DirectCast(serializer.Deserialize(sr), XmlData)
             sr.Close()
@@ -347,9 +347,9 @@ Partial Public Class frmH2554MH
             sub画面項目セット処理()
 
         Catch ex As Exception
-            ' Close may already have run if the failure came after deserializing. Calling it again
-            ' on a StreamReader has no further effect.
-            sr.Close()
+            ' sr is Nothing when the file could not be opened. Close may already have run if the
+            ' failure came after deserializing. Calling it again on a StreamReader has no further effect.
+            If sr IsNot Nothing Then sr.Close()
 
             Dim strMsg As String = ""
 

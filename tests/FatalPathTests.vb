@@ -14,16 +14,16 @@ Public Class FatalPathTests
     End Function
 
     ''' <summary>
-    ''' プログラムを一時フォルダに写し、設定の strFind を strSet に替えて (テストDBで) 起動する
+    ''' プログラムを一時フォルダに写し、設定の strFind を strSet に替えて (テストDBで) 起動する; strOmit の設定ファイルは写さない
     ''' </summary>
-    Private Shared Function fncStartChild(ByVal strFind As String, ByVal strSet As String) As Process
+    Private Shared Function fncStartChild(ByVal strFind As String, ByVal strSet As String, Optional ByVal strOmit As String = "") As Process
         Dim strDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "h2554mh_child")
         If IO.Directory.Exists(strDir) Then IO.Directory.Delete(strDir, True)
         IO.Directory.CreateDirectory(IO.Path.Combine(strDir, "INI"))
         For Each strFile As String In IO.Directory.GetFiles(gstrOutDir).Where(Function(f) f.EndsWith(".dll") OrElse f.EndsWith("H2554MH.exe"))
             IO.File.Copy(strFile, IO.Path.Combine(strDir, IO.Path.GetFileName(strFile)))
         Next
-        For Each strFile As String In IO.Directory.GetFiles(IO.Path.Combine(gstrOutDir, "INI"))
+        For Each strFile As String In IO.Directory.GetFiles(IO.Path.Combine(gstrOutDir, "INI")).Where(Function(f) IO.Path.GetFileName(f) <> strOmit)
             IO.File.WriteAllText(IO.Path.Combine(strDir, "INI", IO.Path.GetFileName(strFile)),
                                  Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(strFile), strFind, strSet).Replace("Database=h2554mh;", "Database=h2554mh_test;"))
         Next
@@ -43,9 +43,14 @@ Public Class FatalPathTests
         Return True
     End Function
 
-    <Fact>
-    Public Sub UnreachableDatabase_ShowsMessageThenEnds()
-        Using prc As Process = fncStartChild("Port=5432", "Port=1")
+    ''' <summary>
+    ''' DBに繋がらない、画面定義ファイルがない: どちらも確認の後に終了する
+    ''' </summary>
+    <Theory>
+    <InlineData("Port=5432", "Port=1", "")>
+    <InlineData("", "", "H2554MH_歩積み変更入力.xml")>
+    Public Sub UnreachableDatabaseOrNoScreenDefinition_ShowsMessageThenEnds(ByVal strFind As String, ByVal strSet As String, ByVal strOmit As String)
+        Using prc As Process = fncStartChild(strFind, strSet, strOmit)
             Try
                 Dim blnShown As Boolean = False
                 Dim sw = Stopwatch.StartNew()
