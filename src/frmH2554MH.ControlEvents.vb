@@ -20,25 +20,25 @@ Partial Public Class frmH2554MH
         Dim msg As String   'エラーメッセージ
         msg = ""
 
-        ' Checks header fields 2 to 9 in index order and reports only the first empty one; idx is
-        ' left on it for the focus call.
-        For idx = 2 To 9
+        ' Checks header fields 店舗 to 伝票番号 in index order and reports only the first empty
+        ' one; idx is left on it for the focus call.
+        For idx = KeyCtrl.店舗 To KeyCtrl.伝票番号
             If mctrlKey(idx).Text = "" Then
                 Select Case idx
-                    Case 2  '店舗番号
+                    Case KeyCtrl.店舗  '店舗番号
                         msg = "店舗番号の入力がありません" : GoTo FuncEnd
-                    Case 6  '対象期間開始
+                    Case KeyCtrl.対象期間開始  '対象期間開始
                         msg = "対象期間の入力がありません" : GoTo FuncEnd
-                    Case 7  '対象期間終了
+                    Case KeyCtrl.対象期間終了  '対象期間終了
                         msg = "対象期間の入力がありません" : GoTo FuncEnd
-                    Case 5  '担当者
+                    Case KeyCtrl.担当者  '担当者
                         msg = "担当者の入力がありません" : GoTo FuncEnd
-                    Case 8  '処理日付
+                    Case KeyCtrl.処理日付  '処理日付
                         msg = "処理日の入力がありません" : GoTo FuncEnd
-                    Case 9
+                    Case KeyCtrl.伝票番号
                         msg = "伝票番号の入力がありません"
-                    ' Fields 3 and 4 may be empty: the scan goes on to the next field.
-                    Case 3, 4
+                    ' 店舗2 and 備考 may be empty: the scan goes on to the next field.
+                    Case KeyCtrl.店舗2, KeyCtrl.備考
                         Continue For
                 End Select
                 Exit For
@@ -46,8 +46,8 @@ Partial Public Class frmH2554MH
         Next
 
         ' Runs only when no field was reported empty. The staff number must be found in gdtbTANTO,
-        ' with "未登録" treated as not found; idx is set to 5 so focus goes to the staff field.
-        If msg = "" AndAlso "未登録" = fncGetNM_MyTable(gdtbTANTO, CInt(txtTanto.Text)) Then msg = "担当者番号の登録がありません" : idx = 5
+        ' with "未登録" treated as not found; idx is set to 担当者 so focus goes to the staff field.
+        If msg = "" AndAlso "未登録" = fncGetNM_MyTable(gdtbTANTO, CInt(txtTanto.Text)) Then msg = "担当者番号の登録がありません" : idx = KeyCtrl.担当者
 
 FuncEnd:
         If msg <> "" Then
@@ -55,7 +55,7 @@ FuncEnd:
             mctrlKey(idx).Focus() : Return False
         ElseIf msg = "" Then
             ' A slip number of zero fails the check with no message and no focus change.
-            If CInt(mctrlKey(9).Text.Trim) = 0 Then
+            If CInt(mctrlKey(KeyCtrl.伝票番号).Text.Trim) = 0 Then
                 Return False
             End If
         End If

@@ -298,19 +298,19 @@ Partial Public Class frmH2554MH
 
         ' Each screen item is stored from its fixed index in gudt項目Data; the indexes are not in
         ' field order.
-        mXml画面定義.Xml店舗 = fncMake1Line(gudt項目Data(2))
-        mXml画面定義.Xml店舗2 = fncMake1Line(gudt項目Data(3))
+        mXml画面定義.Xml店舗 = fncMake1Line(gudt項目Data(KeyCtrl.店舗))
+        mXml画面定義.Xml店舗2 = fncMake1Line(gudt項目Data(KeyCtrl.店舗2))
 
-        mXml画面定義.Xml備考 = fncMake1Line(gudt項目Data(4))
+        mXml画面定義.Xml備考 = fncMake1Line(gudt項目Data(KeyCtrl.備考))
 
-        mXml画面定義.Xml対象期間開始 = fncMake1Line(gudt項目Data(6))
-        mXml画面定義.Xml対象期間終了 = fncMake1Line(gudt項目Data(7))
+        mXml画面定義.Xml対象期間開始 = fncMake1Line(gudt項目Data(KeyCtrl.対象期間開始))
+        mXml画面定義.Xml対象期間終了 = fncMake1Line(gudt項目Data(KeyCtrl.対象期間終了))
 
 
-        mXml画面定義.Xml担当者 = fncMake1Line(gudt項目Data(5))
-        mXml画面定義.Xml処理日付 = fncMake1Line(gudt項目Data(8))
+        mXml画面定義.Xml担当者 = fncMake1Line(gudt項目Data(KeyCtrl.担当者))
+        mXml画面定義.Xml処理日付 = fncMake1Line(gudt項目Data(KeyCtrl.処理日付))
 
-        mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目Data(9))
+        mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目Data(KeyCtrl.伝票番号))
 
 
         'シリアル化し、XMLファイルに保存する
