@@ -319,7 +319,7 @@ FuncEnd:
                                   ) As Integer
 
         ' 0 is returned when a product is chosen; -1 when the picker closes without one.
-        Const ERROR_ICNO As Integer = 0
+        Const SYOHN_SELECTED As Integer = 0
         Dim row As Integer
         Dim intMasterNo As Integer
         Dim objSYOHN As frmSYOHN_SELECT.mFrmSYOHN_SELECT
@@ -328,7 +328,7 @@ FuncEnd:
         If mrsMeisai.RowCount <= 0 Then Exit Function   '該当行がない場合
 
         row = Me.mrsMeisai.CurrentRow.Index
-        Dim sltangifu As Integer = -1
+        Dim intRet As Integer = -1
 
         Select Case Me.mrsMeisai.CurrentCell.Name
             Case "CODE"
@@ -352,16 +352,16 @@ FuncEnd:
                     If objSYOHN.mblnOutFlag Then
                         CType(sender, GrapeCity.Win.MultiRow.NumericUpDownEditingControl).Value = objSYOHN.mudtOutSYOHN(0).lngCD
                         SelectionActions.MoveToNextCell.Execute(mrsMeisai)
-                        sltangifu = ERROR_ICNO
+                        intRet = SYOHN_SELECTED
                     End If
-                    Return sltangifu
+                    Return intRet
                 End If
-                sltangifu = CInt(fnc検索ByMasterGet(intMasterNo, Nothing))
-                If 0 <= sltangifu Then
-                    CType(sender, Control).Text = sltangifu.ToString
+                intRet = CInt(fnc検索ByMasterGet(intMasterNo, Nothing))
+                If 0 <= intRet Then
+                    CType(sender, Control).Text = intRet.ToString
                     SelectionActions.MoveToNextCell.Execute(mrsMeisai)
                 End If
-                Return sltangifu
+                Return intRet
             Case Else
                 Return -1
         End Select
