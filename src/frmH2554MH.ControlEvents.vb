@@ -500,7 +500,6 @@ FuncEnd:
     Private Function fncCell_JAN(ByVal intMRow As Integer, ByVal lngJAN As Long) As String
         Dim intTenpo As Integer
         Dim intTenpo2 As Integer
-        Dim strMsg As String = ""
 
         intTenpo = fncCheck_CInt(Me.txtTenpo.Text)
         intTenpo2 = fncCheck_CInt(Me.txtTenpo2.Text)
@@ -553,7 +552,6 @@ FuncEnd:
 
     Private Function fncCell_BUMON(ByVal intMRow As Integer, ByVal intCD As Integer) As String
         Dim intTenpo As Integer
-        Dim strMsg As String = ""
 
         intTenpo = fncCheck_CInt(Me.txtTenpo.Text)
         ReDim gobjBumon.mudtBUMON(0)

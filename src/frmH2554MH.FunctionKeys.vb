@@ -605,7 +605,6 @@ Partial Public Class frmH2554MH
         ' without New. Fields set only inside the loop keep nothing from earlier rows because
         ' every one is reassigned.
         Dim udt明細 As clsSYOHN.mclsSYOHN.Data = Nothing
-        Dim jancode As String = ""
         For pr_row = 0 To frm.dgvJanList.RowCount - 1
             With frm.dgvJanList.Rows(pr_row).Cells
                 If CBool(.Item("chkSelect").Value) = True Then

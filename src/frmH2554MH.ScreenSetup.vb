@@ -20,13 +20,11 @@ Partial Public Class frmH2554MH
     ''' </summary>
     Private Sub Disp_SelectJan(frm As frmKisetu)
         Dim intMR As Integer = 0
-        Dim strSelect As String = ""
         Dim utJan As clsSYOHN.mclsSYOHN.Data
 
         utJan = Nothing
 
         intMR = 0
-        strSelect = ""
 
         With frm.dgvJanList
             For ii As Integer = 0 To .RowCount - 1
@@ -296,8 +294,8 @@ Partial Public Class frmH2554MH
         With mrsMeisai
             '背景色設定
             .AlternatingRowsDefaultCellStyle.GradientColors =
-                New Color() {Color.FromArgb(CType(192, Byte), CType(255, Byte), CType(255, Byte)),
-                            Color.FromArgb(CType(192, Byte), CType(255, Byte), CType(255, Byte))}
+                New Color() {Color.FromArgb(192, 255, 255),
+                            Color.FromArgb(192, 255, 255)}
             ' Both gradient colours are the same, so alternating rows show a flat fill whatever
             ' the direction and style.
             .AlternatingRowsDefaultCellStyle.GradientDirection = GrapeCity.Win.MultiRow.GradientDirection.Vertical
@@ -554,7 +552,7 @@ Partial Public Class frmH2554MH
                 gint範囲店舗数 = gdtb店舗範囲.Rows.Count
                 ' An empty store range has no Rows(0) and throws here. The value is the TENPOCD of
                 ' the first row in the table.
-                gint範囲内最小店舗 = CInt(gdtb店舗範囲.Rows(0)("TENPOCD").ToString)
+                gint範囲内最小店舗 = CInt(gdtb店舗範囲.Rows(0)("TENPOCD"))
 
                 mrsMeisai.Focus()
 

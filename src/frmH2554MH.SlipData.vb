@@ -181,7 +181,6 @@ Partial Public Class frmH2554MH
         Dim intMRow As Integer
         Dim intGyo As Integer
         Dim int範囲内行 As Integer
-        Dim intIndex As Integer
 
         fncMake歩積み変更Data = 0
 
@@ -195,7 +194,6 @@ Partial Public Class frmH2554MH
             intGyo = gintLastGyo
         End If
         intMRow = 0
-        intIndex = 0
 
 
         With gobjBUDUMIH
@@ -219,11 +217,11 @@ Partial Public Class frmH2554MH
                 ' A grid row whose line number is still 0 has not been saved yet, so it is
                 ' expanded into one M line per store in the range. A row that already has a line
                 ' number stays a single line: check 2 when kept, 3 when its delete box is ticked.
-                If gudtMeisai(intRow + 1 + intIndex).mintGYO = 0 Then
+                If gudtMeisai(intRow + 1).mintGYO = 0 Then
 
                     For int範囲内行 = 0 To gint範囲店舗数 - 1
                         '備考を除く明細の１行目のデータは必須
-                        With gudtMeisai(intRow + 1 + intIndex)
+                        With gudtMeisai(intRow + 1)
                             '新規処理時、商品の場合
                             If genmMode = 処理Mode.新規 Then
                                 If .mintBUDUMI_FLG = 0 And .mintKUBN = 1 And CInt(mrsMeisai(intRow, "chkDelete").Value) = 0 Then
@@ -245,13 +243,13 @@ Partial Public Class frmH2554MH
                                 intGyo = intGyo + 1
                                 .mintGYO = intGyo
                                 .mintCheck = 1
-                                .mintTENPO = CInt(gdtb店舗範囲.Rows(int範囲内行).Item("TENPOCD").ToString)
+                                .mintTENPO = CInt(gdtb店舗範囲.Rows(int範囲内行).Item("TENPOCD"))
 
                                 intMRow = intMRow + 1
                                 gobjBUDUMIH.mudtM(intMRow) = gudtMeisai(intRow + 1)
                                 ' The copy on the line above carries the row's own store, so the
                                 ' store from the range is written again on the copied line.
-                                gobjBUDUMIH.mudtM(intMRow).mintTENPO = CInt(gdtb店舗範囲.Rows(int範囲内行).Item("TENPOCD").ToString)
+                                gobjBUDUMIH.mudtM(intMRow).mintTENPO = CInt(gdtb店舗範囲.Rows(int範囲内行).Item("TENPOCD"))
 
 
                             End If
@@ -309,11 +307,6 @@ Partial Public Class frmH2554MH
     Public Function fncGetパーセント歩積み額(ByVal dec素原価 As Decimal, ByVal int端数処理 As Integer, ByVal decパーセント歩積み As Decimal) As Decimal
 
         fncGetパーセント歩積み額 = 0
-        Dim intNo As Integer = 1
-
-        Dim blnFound As Boolean
-        blnFound = True
-
         ' Input and result are fields on the shared gobj共通歩積み, so each call overwrites what the
         ' previous call left there.
         With gobj共通歩積み
@@ -377,7 +370,7 @@ Partial Public Class frmH2554MH
 
         Dim strMsg As String = ""
         Dim blnCheck As Boolean = False
-        Dim lngCol(0) As DataColumn
+        Dim uc(0) As DataColumn
 
         ' The executed flag is read from the first line only. Locking is deferred to the end so
         ' the slip is still shown.
@@ -402,8 +395,8 @@ Partial Public Class frmH2554MH
         ' loads.
         If gdtb店舗範囲 Is Nothing Then
             gdtb店舗範囲 = New DataTable
-            lngCol(0) = gdtb店舗範囲.Columns.Add("TENPOCD", GetType(Integer))
-            gdtb店舗範囲.PrimaryKey = lngCol
+            uc(0) = gdtb店舗範囲.Columns.Add("TENPOCD", GetType(Integer))
+            gdtb店舗範囲.PrimaryKey = uc
 
             gdtb店舗範囲.Columns.Add("TENPONM", GetType(String))
 
@@ -415,7 +408,7 @@ Partial Public Class frmH2554MH
         End With
         gint範囲店舗数 = gdtb店舗範囲.Rows.Count
         ' This reads the first row, so a range with no stores throws here.
-        gint範囲内最小店舗 = gdtb店舗範囲.Rows(0).Item("TENPOCD").ToString
+        gint範囲内最小店舗 = CInt(gdtb店舗範囲.Rows(0).Item("TENPOCD"))
 
         Call subDisp_MrsGrid(gobjBUDUMIH.mintM_Max)
 
@@ -692,7 +685,7 @@ Partial Public Class frmH2554MH
                 ' 数字を入力した場合
                 ' エディティングコントロール取得
                 Dim tb As Control = CType(sender, Control)
-                If tb.Text Is Nothing = False Then
+                If tb.Text IsNot Nothing Then
 
                     ' 小数点文字の判定.
                     Dim s As String = tb.Text
