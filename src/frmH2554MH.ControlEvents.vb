@@ -27,13 +27,13 @@ Partial Public Class frmH2554MH
                 Select Case idx
                     Case KeyCtrl.店舗  '店舗番号
                         msg = "店舗番号の入力がありません" : GoTo FuncEnd
-                    Case KeyCtrl.対象期間開始  '対象期間開始
+                    Case KeyCtrl.対象期間開始
                         msg = "対象期間の入力がありません" : GoTo FuncEnd
-                    Case KeyCtrl.対象期間終了  '対象期間終了
+                    Case KeyCtrl.対象期間終了
                         msg = "対象期間の入力がありません" : GoTo FuncEnd
-                    Case KeyCtrl.担当者  '担当者
+                    Case KeyCtrl.担当者
                         msg = "担当者の入力がありません" : GoTo FuncEnd
-                    Case KeyCtrl.処理日付  '処理日付
+                    Case KeyCtrl.処理日付
                         msg = "処理日の入力がありません" : GoTo FuncEnd
                     Case KeyCtrl.伝票番号
                         msg = "伝票番号の入力がありません"
