@@ -346,7 +346,8 @@ Partial Public Class frmH2554MH
 
         Catch ex As Exception
             ' sr is Nothing when the file could not be opened. Close may already have run if the
-            ' failure came after deserializing. Calling it again on a StreamReader has no further effect.
+            ' failure came after deserializing. Calling it again on a StreamReader has no further
+            ' effect.
             If sr IsNot Nothing Then sr.Close()
 
             Dim strMsg As String = ""
